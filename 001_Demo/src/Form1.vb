@@ -147,7 +147,12 @@ Public Class Form1
         ' An empty or missing path does nothing, and otherwise the file opens in its associated
         ' program.
         If System.IO.File.Exists(TextLogfile.Text.ToString) Then
-            System.Diagnostics.Process.Start(TextLogfile.Text)
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                ' Mono's shell execute never hands a document on to its opener, so it is called here.
+                System.Diagnostics.Process.Start("xdg-open", """" & TextLogfile.Text & """")
+            Else
+                System.Diagnostics.Process.Start(TextLogfile.Text)
+            End If
         End If
     End Sub
 
