@@ -98,6 +98,7 @@ Public Class WebForm1
             ' "<root>\Mmsc\Mm1\X" becomes "X".
             strCountry = Replace(strCountry, strInstallDir, "")
             strCountry = Replace(strCountry, "\", "")
+            strCountry = Replace(strCountry, "/", "")
 
             cbCountries.Items.Insert(i, strCountry)
             i = i + 1
@@ -143,6 +144,7 @@ Public Class WebForm1
 
                 'Filter country code and .mm1
                 strProvider = Replace(strProvider, GetInstallDir(), "")
+                strProvider = Replace(strProvider, "/", "\")
                 ' Removing "\country\" and ".mm1" leaves the bare provider name, which is also
                 ' posted back as its value.
                 strProvider = Replace(strProvider, "\" & cbCountries.SelectedItem.Value & "\", "")
@@ -244,9 +246,9 @@ Public Class WebForm1
 
     'Returns True if strPath resolves to a location below the folder strBase
     Private Function IsInsideFolder(ByVal strBase As String, ByVal strPath As String) As Boolean
-        ' The trailing backslash stops a sibling such as "Mm1x" from matching base "Mm1".
+        ' The trailing separator stops a sibling such as "Mm1x" from matching base "Mm1".
         ' GetFullPath resolves ".." first, so "Mm1\..\Mm1x" is rejected.
-        Dim strFullBase As String = Path.GetFullPath(strBase).TrimEnd("\"c) & "\"
+        Dim strFullBase As String = Path.GetFullPath(strBase).TrimEnd(Path.DirectorySeparatorChar) & Path.DirectorySeparatorChar
         Dim strFullPath As String = Path.GetFullPath(strPath)
         ' The comparison ignores case, as Windows paths do.
         Return strFullPath.ToLower().StartsWith(strFullBase.ToLower())

@@ -1,0 +1,1 @@
+<%@ Application Inherits="MMSToolKitVB.Global" Language="C#" %>
