@@ -105,6 +105,7 @@ namespace MMSToolKit
 				string tmp = sDir[i].ToString();
 				tmp = tmp.Replace(installdir(), "");
 				tmp = tmp.Replace("\\", "");
+				tmp = tmp.Replace("/", "");
 
 				cbCountries.Items.Insert(i, tmp);
 			}		
@@ -129,6 +130,7 @@ namespace MMSToolKit
 				string tmp = arrFiles[i].ToString();
 				tmp = tmp.Replace(strCountry, "");
 				tmp = tmp.Replace("\\", "");
+				tmp = tmp.Replace("/", "");
 				tmp = tmp.Replace(".mm1", "");
 			
 				cbProviders.Items.Insert(i, tmp);

@@ -1,0 +1,1 @@
+<%@ Application Inherits="MMSToolKit.Global" Language="C#" %>
