@@ -22,8 +22,7 @@ Public Class MM4Connection
     Public Sub ProviderLoadConfig(ByVal file As String)
         Dim settings = ReadSettings(file)
         Dim port As Integer
-        If settings Is Nothing OrElse Not settings.ContainsKey("Host") OrElse Not settings.ContainsKey("Account") _
-            OrElse Not settings.ContainsKey("Password") OrElse Not settings.ContainsKey("Port") _
+        If settings Is Nothing OrElse Not {"Host", "Port", "Account", "Password"}.All(AddressOf settings.ContainsKey) _
             OrElse Not Integer.TryParse(settings("Port"), port) Then
             LastError = BadConfig
             Return
