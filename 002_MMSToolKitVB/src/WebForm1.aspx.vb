@@ -36,8 +36,8 @@ Public Class WebForm1
 
     ''' <summary>
     ''' This runs on every request, postbacks included, and before btnSend_Click. The toolkit
-    ''' objects are therefore new on each request, and the lists are rebuilt before the send handler
-    ''' reads them.
+    ''' objects are therefore new on each request, and the country and provider lists are rebuilt
+    ''' before the send handler reads them. The device list is built on the first request only.
     ''' </summary>
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim intDeviceCount As Integer
@@ -50,12 +50,15 @@ Public Class WebForm1
 
         'List answering machines in cbDevices
         intDeviceCount = objConnection.GetDeviceCount
-        cbDevices.Items.Clear()
-        For i = 0 To intDeviceCount - 1
+        ' On a postback the list comes back from view state, with the posted device selected.
+        If Not IsPostBack Then
+            cbDevices.Items.Clear()
+            For i = 0 To intDeviceCount - 1
 
-            cbDevices.Items.Insert(i, objConnection.GetDevice(i))
+                cbDevices.Items.Insert(i, objConnection.GetDevice(i))
 
-        Next
+            Next
+        End If
 
         ' ListCountries must run first because ListProviders reads cbCountries.SelectedItem, which
         ' ListCountries selects from the posted value.

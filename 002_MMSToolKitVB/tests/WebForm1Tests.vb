@@ -25,11 +25,12 @@ Public Class WebForm1Tests
         Return Regex.Match(page, "<input type=""text"" (?:value=""([^""]*)"" )?readonly=""ReadOnly"" name=""txtResults""").Groups(1).Value
     End Function
 
-    ' Chooses the Netherlands, then sends with its provider TulpTel; returns the page and the subject.
+    ' Chooses the Netherlands, then sends with its provider TulpTel on the second device;
+    ' returns the page and the subject.
     Private Function Send(ByVal url As String, ByVal recipient As String) As Tuple(Of String, String)
         Dim subject = Guid.NewGuid().ToString()
         Dim page = Post(New Net.WebClient().DownloadString(PageUrl), PageUrl, "__EVENTTARGET", "cbCountries", "cbCountries", "Netherlands")
-        page = Post(page, url, "cbCountries", "Netherlands", "cbProviders", "TulpTel", "cbDevices", "MM1 Stand-in Modem",
+        page = Post(page, url, "cbCountries", "Netherlands", "cbProviders", "TulpTel", "cbDevices", "MM1 Stand-in Phone",
                     "cbImage", "2", "txtTo", recipient, "txtFrom", "+31622222222", "txtSubject", subject,
                     "txtMessage", "Hello from the VB page", "txtPin", "1234", "btnSend", "Send")
         Return Tuple.Create(page, subject)
@@ -44,7 +45,7 @@ Public Class WebForm1Tests
     <Fact>
     Public Sub Lists_ShowTheDevice_TheCountries_AndThePostedCountrysProviders()
         Dim page = New Net.WebClient().DownloadString(PageUrl)
-        Assert.Equal({"MM1 Stand-in Modem"}, Options(page, "cbDevices"))
+        Assert.Equal({"MM1 Stand-in Modem", "MM1 Stand-in Phone"}, Options(page, "cbDevices"))
         Assert.Equal({"Belgium", "Netherlands"}, Options(page, "cbCountries").OrderBy(Function(c) c))
         Assert.Empty(Options(page, "cbProviders"))
 
@@ -59,7 +60,7 @@ Public Class WebForm1Tests
         Assert.Equal("Success", Result(sent.Item1))
         Assert.Contains("<option selected=""selected"" value=""TulpTel"">", sent.Item1)
         Dim message = Outbox(sent.Item2)
-        Assert.Contains("Device: MM1 Stand-in Modem", message)
+        Assert.Contains("Device: MM1 Stand-in Phone", message)
         Assert.Contains("MMSC: http://mmsc.tulptel.example/mms", message)
         Assert.Contains("To: +31633333333", message)
         Assert.Contains("From: +31622222222", message)

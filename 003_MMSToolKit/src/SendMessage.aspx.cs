@@ -53,13 +53,17 @@ namespace MMSToolKit
 			listDirectory();
 			cbCountries_Change(null, null);
 
-			cbDevice.Items.Clear();
-			int nDeviceCount = objConnection.GetDeviceCount();
-			if ( nDeviceCount == 0)
-				cbDevice.Items.Insert(0, "No devices installed...");
+			// On a postback the device list comes back from view state, with the posted device selected.
+			if ( !IsPostBack )
+			{
+				cbDevice.Items.Clear();
+				int nDeviceCount = objConnection.GetDeviceCount();
+				if ( nDeviceCount == 0)
+					cbDevice.Items.Insert(0, "No devices installed...");
 
-			for ( int i = 0; i < nDeviceCount; i++ )
-				cbDevice.Items.Insert(i, objConnection.GetDevice(i));
+				for ( int i = 0; i < nDeviceCount; i++ )
+					cbDevice.Items.Insert(i, objConnection.GetDevice(i));
+			}
 		}
 
 		private void cbCountries_Change(object sender, System.EventArgs e)

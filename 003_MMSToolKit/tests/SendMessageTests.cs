@@ -30,11 +30,11 @@ namespace MMSToolKitTests
 			return Regex.Matches(html, "<option[^>]*>([^<]*)</option>").Cast<Match>().Select(m => m.Groups[1].Value).OrderBy(o => o).ToArray();
 		}
 
-		// Changes the country to the Netherlands, then sends with its provider TulpTel.
+		// Changes the country to the Netherlands, then sends with its provider TulpTel on the second device.
 		private string Send(string recipient, string subject)
 		{
 			string page = Post(new WebClient().DownloadString(pageUrl), "__EVENTTARGET", "cbCountries", "cbCountries", "Netherlands");
-			page = Post(page, "cbCountries", "Netherlands", "cbProviders", "TulpTel", "cbDevice", "MM1 Stand-in Modem",
+			page = Post(page, "cbCountries", "Netherlands", "cbProviders", "TulpTel", "cbDevice", "MM1 Stand-in Phone",
 				"cbImage", "3", "txtTo", recipient, "txtFrom", "+31655555555", "txtSubject", subject,
 				"txtMessage", "Hello from the C# page", "txtPin", "1234", "btnSend", "Send");
 			return Regex.Match(page, "<input type=\"text\" (?:value=\"([^\"]*)\" )?readonly=\"ReadOnly\" name=\"txtResults\"").Groups[1].Value;
@@ -50,7 +50,7 @@ namespace MMSToolKitTests
 		public void Lists_ShowTheDeviceAndCountries_AndChangingTheCountryListsItsProviders()
 		{
 			string page = new WebClient().DownloadString(pageUrl);
-			Assert.Equal(new[] { "MM1 Stand-in Modem" }, Options(page, "cbDevice"));
+			Assert.Equal(new[] { "MM1 Stand-in Modem", "MM1 Stand-in Phone" }, Options(page, "cbDevice"));
 			Assert.Equal(new[] { "Belgium", "Netherlands" }, Options(page, "cbCountries"));
 			Assert.Empty(Options(page, "cbProviders"));
 
@@ -65,7 +65,7 @@ namespace MMSToolKitTests
 			string subject = Guid.NewGuid().ToString();
 			Assert.Equal("0 : Success", Send("+31666666666", subject));
 			string message = Outbox(subject);
-			Assert.Contains("Device: MM1 Stand-in Modem", message);
+			Assert.Contains("Device: MM1 Stand-in Phone", message);
 			Assert.Contains("MMSC: http://mmsc.tulptel.example/mms", message);
 			Assert.Contains("To: +31666666666", message);
 			Assert.Contains("From: +31655555555", message);

@@ -1,9 +1,9 @@
 ' Stand-in for the MMS toolkit's COM library (AMmsCtrl): MM1 goes through a device (a modem) to an
-' operator's MMSC, and neither can be had here. This connection lists one stand-in device, checks
+' operator's MMSC, and neither can be had here. This connection lists two stand-in devices, checks
 ' what it is handed, and writes each message that it "sends" to a new file in the outbox folder
 ' MMSOutbox under the temp directory.
 Public Class MM1Connection
-    Private Shared ReadOnly Devices() As String = {"MM1 Stand-in Modem"}
+    Private Shared ReadOnly Devices() As String = {"MM1 Stand-in Modem", "MM1 Stand-in Phone"}
     Private mmsc As String
     Private connected As Boolean
 
