@@ -146,7 +146,7 @@ Public Class Form1
     Sub ButtonView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonView.Click
         ' An empty or missing path does nothing, and otherwise the file opens in its associated
         ' program.
-        If System.IO.File.Exists(TextLogfile.Text.ToString) Then
+        If System.IO.File.Exists(TextLogfile.Text) Then
             If Environment.OSVersion.Platform = PlatformID.Unix Then
                 ' Mono's shell execute never hands a document on to its opener, so it is called here.
                 System.Diagnostics.Process.Start("xdg-open", """" & TextLogfile.Text & """")

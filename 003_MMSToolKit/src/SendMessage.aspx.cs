@@ -198,7 +198,7 @@ namespace MMSToolKit
                 string sImage;
                 sImage = "img" + cbImage.SelectedItem.Value + ".gif";
 
-                string sFile = Server.MapPath(sImage).ToString();
+                string sFile = Server.MapPath(sImage);
                 object oAttachmentType = null;
 
                 objSlide.AddAttachment(sFile, ref oAttachmentType);
@@ -219,7 +219,7 @@ namespace MMSToolKit
 
             if ( objConnection.LastError == 0 )
             {
-                string sFile = installdir().ToString();
+                string sFile = installdir();
 
                 sFile = sFile + "\\" + Request["cbCountries"];
                 sFile = sFile + "\\" + cbProviders.SelectedItem.Value;
