@@ -139,9 +139,6 @@ Public Class WebForm1
             intConfigCount = Directory.GetFiles(strInstallDir).Length
 
             cbProviders.Items.Clear()
-            i = 0
-
-            cbProviders.Items.Clear()
             For i = 0 To intConfigCount - 1
                 strProvider = arrConfigs(i)
 

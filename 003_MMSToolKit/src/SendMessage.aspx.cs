@@ -96,7 +96,7 @@ namespace MMSToolKit
 		private void listDirectory()
 		{
 			int cntDir = System.IO.Directory.GetDirectories(installdir()).Length;
-			object[] sDir = new object[cntDir];
+			object[] sDir;
 
 			int i = 0;
 		
@@ -124,7 +124,6 @@ namespace MMSToolKit
 			
 			int i = 0;
 
-			arrFiles = new object[nFileCount];
 			arrFiles = System.IO.Directory.GetFiles(strCountry);
 
 			cbProviders.Items.Clear();
