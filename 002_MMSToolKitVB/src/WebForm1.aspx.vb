@@ -49,9 +49,9 @@ Public Class WebForm1
         objMessage = New AMmsCtrl.MMSMessage
 
         'List answering machines in cbDevices
-        intDeviceCount = objConnection.GetDeviceCount
         ' On a postback the list comes back from view state, with the posted device selected.
         If Not IsPostBack Then
+            intDeviceCount = objConnection.GetDeviceCount
             cbDevices.Items.Clear()
             For i = 0 To intDeviceCount - 1
 
